@@ -226,21 +226,21 @@ Public Class ICViewPStru
                 .Columns("itemcode").Width = 80
                 .Columns("itemdesc").Width = 200
                 .Columns("pkngunit").Width = 75
-                .Columns("Brand").Width = 150
+                .Columns("brand").Width = 150
                 ' These columns are hidden in the grid, so they are also left out of the printed
                 ' HTML.
-                .Columns("BranCode").Visible = False
-                .Columns("Branch").Width = 100
-                .Columns("BranCurrency").Width = 75
-                .Columns("PurchasePrice").Width = 100
-                .Columns("SalesPrice").Width = 100
-                .Columns("CostPrice").Width = 100
-                .Columns("Qty").Visible = False
-                .Columns("Rate").Visible = False
-                .Columns("Amount").Visible = False
-                .Columns("PurchasePrice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns("SalesPrice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns("CostPrice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("brancode").Visible = False
+                .Columns("branch").Width = 100
+                .Columns("brancurrency").Width = 75
+                .Columns("purchaseprice").Width = 100
+                .Columns("salesprice").Width = 100
+                .Columns("costprice").Width = 100
+                .Columns("qty").Visible = False
+                .Columns("rate").Visible = False
+                .Columns("amount").Visible = False
+                .Columns("purchaseprice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("salesprice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("costprice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             End With
             ' The grid does not allow added rows, so RowCount is exactly the number of data rows.
             If DataGridView1.RowCount > 0 Then
