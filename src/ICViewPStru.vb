@@ -90,6 +90,17 @@ Public Class ICViewPStru
         BranDefault.Visible = snoofbranches > 1
     End Sub
 
+    Private Sub BranAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BranAll.Click
+        For ictr As Integer = 0 To BranchList.Items.Count - 1
+            BranchList.SetItemChecked(ictr, True)
+        Next
+    End Sub
+    Private Sub BranDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BranDefault.Click
+        For ictr As Integer = 0 To BranchList.Items.Count - 1
+            BranchList.SetItemChecked(ictr, dtbranches.Rows(ictr)("brancode") = sBranCode)
+        Next
+    End Sub
+
     Private Sub h_acctcdfm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_itemcdfm.Click
         ' The branch code is converted to Integer for the lookup. Non-numeric text makes this
         ' throw.
@@ -299,6 +310,12 @@ Public Class ICViewPStru
             MsgBox("No Data Exist to Export!")
             Exit Sub
         Else
+            ' Excel opens the report's HTML table saved as .xls.
+            Dim dlgSave As New SaveFileDialog
+            dlgSave.Filter = "Excel Files (*.xls)|*.xls"
+            If dlgSave.ShowDialog() = DialogResult.OK Then
+                File.WriteAllText(dlgSave.FileName, ConvertToHtmlFile())
+            End If
         End If
 
     End Sub
