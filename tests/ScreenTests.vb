@@ -111,6 +111,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub ShowOnNoRowsSaysSo()
         Using frm As ICViewPStru = OpenScreen("1111111", 3)
+            ' I004 is cancelled: its branch price is left out.
             frm.itemcdfm.Text = "I004"
             Assert.Equal("Data not exist for selected criteria", MessageOf(Sub() frm.cmdShowReport.PerformClick()))
         End Using
