@@ -136,11 +136,11 @@ Public Class ICViewPStru
             Exit Sub
         End If
         sbranlist = ""
-        ' Each checked entry reads "code - desc", and only its first character goes into the list.
+        ' Each checked entry reads "code - desc", and the code before " - " goes into the list.
         ' The codes are joined by commas with no quotes and then inlined into both IN clauses.
         For Each item In BranchList.CheckedItems
             If Len(Trim(sbranlist)) <> 0 Then sbranlist += ","
-            sbranlist += Microsoft.VisualBasic.Left(UCase(item.ToString), 1)
+            sbranlist += Microsoft.VisualBasic.Left(UCase(item.ToString), InStr(item.ToString, " - ") - 1)
         Next
         ' If no branch is checked, no query is run at all.
         If Len(Trim(sbranlist)) <= 0 Then

@@ -96,6 +96,16 @@ Public Class ScreenTests
             Next
             Assert.True(frm.cmdPrnt.Enabled)
         End Using
+        ' A two-digit branch code goes into the filter whole.
+        Using frm As ICViewPStru = OpenScreen("1111111", 12)
+            frm.BranchList.SetItemChecked(0, False)
+            frm.BranchList.SetItemChecked(3, True)
+            frm.itemcdfm.Text = "I001"
+            frm.cmdShowReport.PerformClick()
+            Dim dvRows As DataView = frm.DataGridView1.DataSource
+            Assert.Equal(12, CInt(dvRows(0)("brancode")))
+            Assert.Equal(1, dvRows.Count)
+        End Using
     End Sub
 
     <Fact>
