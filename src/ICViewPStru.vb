@@ -45,7 +45,7 @@ Public Class ICViewPStru
 
     End Function
 
-    Private Sub GLListAcct_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ICViewPStru_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ComponentVersion As String = ""
         Dim ComponentFileInfo
         Dim LibraryName As String = Me.GetType().Assembly.GetName().Name
@@ -101,14 +101,14 @@ Public Class ICViewPStru
         Next
     End Sub
 
-    Private Sub h_acctcdfm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_itemcdfm.Click
+    Private Sub h_itemcdfm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_itemcdfm.Click
         ' The branch code is converted to Integer for the lookup. Non-numeric text makes this
         ' throw.
         itemcdfm.Text = HelpShow("itemcode", Me.Name, itemcdfm.Text, "itemcode", CType(sBranCode, Integer), "")
         itemcdfm.Focus()
     End Sub
 
-    Private Sub acctcdfm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles itemcdfm.KeyDown
+    Private Sub itemcdfm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles itemcdfm.KeyDown
         If e.KeyCode = Keys.F2 Then
             itemcdfm.Text = HelpShow("itemcode", Me.Name, itemcdfm.Text, "itemcode", CType(sBranCode, Integer), "")
             itemcdfm.Focus()
@@ -298,14 +298,14 @@ Public Class ICViewPStru
     ''' <summary>
     ''' This puts the cursor back to the default when the form is disposed.
     ''' </summary>
-    Private Sub ListAcct_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub ICViewPStru_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
     End Sub
     Private Sub DataGridView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
-    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Sub ExportToExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         If DataGridView1.Rows.Count <= 0 Then
             MsgBox("No Data Exist to Export!")
             Exit Sub

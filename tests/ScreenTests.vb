@@ -206,7 +206,7 @@ Public Class ScreenTests
     Public Sub PrintAndExportOnEmptyGridSaySo()
         Using frm As ICViewPStru = OpenScreen("1111111", 3)
             Assert.Equal("Data not exist for selected criteria", MessageOf(Sub() frm.cmdPrnt.PerformClick()))
-            Assert.Equal("No Data Exist to Export!", MessageOf(Sub() frm.CompanyProfileToolStripMenuItem.PerformClick()))
+            Assert.Equal("No Data Exist to Export!", MessageOf(Sub() frm.ExportToExcelToolStripMenuItem.PerformClick()))
         End Using
     End Sub
 
@@ -222,7 +222,7 @@ Public Class ScreenTests
                         ctlControls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
                         ctlControls.OfType(Of Button).First(Function(c) c.Text = "Save").PerformClick()
                     End Sub)
-            frm.CompanyProfileToolStripMenuItem.PerformClick()
+            frm.ExportToExcelToolStripMenuItem.PerformClick()
             Assert.Equal(ReportHtml(frm), File.ReadAllText(sFile))
         End Using
         File.Delete(sFile)
