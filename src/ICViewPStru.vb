@@ -21,7 +21,7 @@ Public Class ICViewPStru
             Case Keys.Enter
                 ' This matches the exact runtime type name only. A control derived from TextBox or
                 ' ComboBox gets the default Enter handling.
-                Dim activeCtlType As String = Me.ActiveControl.GetType().Name.Trim().ToString().ToUpper()
+                Dim activeCtlType As String = Me.ActiveControl.GetType().Name.Trim().ToUpper()
                 Select Case activeCtlType
                     Case "TextBox".ToUpper
                         ' In plain input controls, Enter moves to the next control instead of
@@ -71,14 +71,12 @@ Public Class ICViewPStru
         ' handler only changes Enabled.
         cmdPrnt.Visible = AlowPrnt
 
-        Dim dtTable1 As DataTable
         BranchList.Enabled = True
         BranchList.Items.Clear()
-        dtTable1 = dtbranches
-        For ictr As Integer = 0 To dtTable1.Rows.Count - 1
-            BranchList.Items.Add(dtTable1.Rows(ictr)("brancode") & " - " & dtTable1.Rows(ictr)("brandesc"))
+        For ictr As Integer = 0 To dtbranches.Rows.Count - 1
+            BranchList.Items.Add(dtbranches.Rows(ictr)("brancode") & " - " & dtbranches.Rows(ictr)("brandesc"))
             ' Only the user's home branch starts checked.
-            If dtTable1.Rows(ictr)("brancode") = sBranCode Then
+            If dtbranches.Rows(ictr)("brancode") = sBranCode Then
                 BranchList.SetItemCheckState(ictr, CheckState.Checked)
             End If
         Next
@@ -281,13 +279,12 @@ Public Class ICViewPStru
         ' value does nothing.
         If destout = 1 Or destout = 2 Then
             Me.Cursor = Cursors.Default
-            Dim sFilename As String = ""
-            ' The return value is HTML markup, not a path. It is handed straight to DocumentText.
-            sFilename = ConvertToHtmlFile()
+            ' The HTML markup is handed straight to DocumentText.
+            Dim sReportHtml As String = ConvertToHtml()
             Me.Cursor = Cursors.Default
             Dim showHTMLReport As New ShowHTMLRpt
             With showHTMLReport
-                .WebBrowser1.DocumentText = sFilename
+                .WebBrowser1.DocumentText = sReportHtml
                 .ShowDialog()
             End With
         End If
@@ -314,7 +311,7 @@ Public Class ICViewPStru
             Dim dlgSave As New SaveFileDialog
             dlgSave.Filter = "Excel Files (*.xls)|*.xls"
             If dlgSave.ShowDialog() = DialogResult.OK Then
-                File.WriteAllText(dlgSave.FileName, ConvertToHtmlFile())
+                File.WriteAllText(dlgSave.FileName, ConvertToHtml())
             End If
         End If
 
@@ -345,8 +342,7 @@ Public Class ICViewPStru
     ''' The HTML is built from the grid as it is shown. It uses visible columns only, in grid order,
     ''' with the header text as captions.
     ''' </summary>
-    Private Function ConvertToHtmlFile() As String
-        Dim sOutput As String = ""
+    Private Function ConvertToHtml() As String
         Dim sHtml As New StringBuilder
         sHtml.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
         sHtml.Append("<head>")
@@ -363,10 +359,6 @@ Public Class ICViewPStru
         sHtml.Append("<center><h1>" + scompnameprint + "</center></h1>")
         sHtml.Append("<center><h3>Item Price Structure</center></h3>")
         sHtml.Append("<br />")
-        Dim skiprepeat As String = ""
-        skiprepeat = "ROWID,ITEMCODE,ITEMDESC,PKNGUNIT,BRANDDESC,BRANCODE,BRANDESC,BRANCURRENCY,PRPRICE,WHPRICE"
-        Dim skiprepeat2 As String = ""
-        skiprepeat2 = "ROWID,PRPRICE,WHPRICE"
         sHtml.Append("<p class='ex1'>")
         sHtml.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
         sHtml.Append("style='border: solid 1px blue; font-size: x-small;'>")
@@ -416,8 +408,7 @@ Public Class ICViewPStru
         sHtml.Append("</p>")
         sHtml.Append("</body>")
         sHtml.Append("</html>")
-        sOutput = sHtml.ToString()
-        Return sOutput
+        Return sHtml.ToString()
     End Function
 
 End Class

@@ -58,7 +58,7 @@ Public Class ScreenTests
     End Function
 
     Private Function ReportHtml(ByVal frm As ICViewPStru) As String
-        Return GetType(ICViewPStru).GetMethod("ConvertToHtmlFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+        Return GetType(ICViewPStru).GetMethod("ConvertToHtml", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
     End Function
 
     <Fact>
