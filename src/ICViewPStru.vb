@@ -279,7 +279,6 @@ Public Class ICViewPStru
         ' value does nothing.
         If destout = 1 Or destout = 2 Then
             Me.Cursor = Cursors.Default
-            ' The HTML markup is handed straight to DocumentText.
             Dim sReportHtml As String = ConvertToHtml()
             Me.Cursor = Cursors.Default
             Dim showHTMLReport As New ShowHTMLRpt
